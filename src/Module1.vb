@@ -3,7 +3,7 @@ Imports Microsoft.Win32
 Friend Module Module1
     ' Win32APIの宣言：全体
     Public Declare Function FindWindow Lib "user32" Alias _
-          "FindWindowA" (ByVal lpClassName As String, ByVal _
+          "FindWindowA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpClassName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal _
           lpWindowName As String) As Int32
 
     'MsgBoxのパラメータ
