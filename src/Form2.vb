@@ -28,12 +28,12 @@ Public Class Form2
         frm3.ProgressBar1.Maximum = mails.Count
         frm3.Show()
         For i As Integer = 1 To mails.Count
-            ' Form3's buttons work between mails.
-            Application.DoEvents()
             If exitflag Then Exit For
             Dim mail As Outlook.MailItem = mails(i)
             ListView1.Items.Add(New ListViewItem(New String() {mail.ReceivedTime.ToString("yyyy/MM/dd HH:mm"), mail.SenderName, mail.Subject}))
             frm3.ProgressBar1.Value = i
+            ' Form3's buttons work between mails.
+            Application.DoEvents()
         Next
         frm3.Close()
     End Sub
