@@ -93,11 +93,13 @@ Public Class MailItem
     Friend Sub New(ByVal file As String)
         For Each line As String In IO.File.ReadLines(file)
             If line = "" Then Exit For
-            Dim value As String = line.Substring(line.IndexOf(":") + 1).Trim()
-            Select Case line.Substring(0, Math.Max(line.IndexOf(":"), 0)).ToLower()
+            Dim colon As Integer = line.IndexOf(":")
+            If colon < 0 Then Continue For
+            Dim value As String = line.Substring(colon + 1).Trim()
+            Select Case line.Remove(colon).ToLower()
                 Case "from"
                     ' "Name <address>" gives Name; a bare address stays as it is.
-                    If value.Contains("<") And Not value.StartsWith("<") Then value = value.Remove(value.IndexOf("<")).Trim().Trim(""""c)
+                    If value.IndexOf("<") > 0 Then value = value.Remove(value.IndexOf("<")).Trim().Trim(""""c)
                     SenderName = value
                 Case "subject"
                     Subject = value
