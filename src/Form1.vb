@@ -30,7 +30,7 @@ Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If ComboBox1.SelectedItem Is Nothing Then
-            MsgBox("メールフォルダを選択してください。", 48, "メール pickup")
+            MsgBox("メールフォルダを選択してください。", vbExclamation, "メール pickup")
             Exit Sub
         End If
         Select_box = ComboBox1.SelectedItem
